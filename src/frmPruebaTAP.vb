@@ -1,0 +1,4 @@
+Partial Public Class frmPruebaTAP
+    Inherits System.Windows.Forms.Form
+
+End Class
