@@ -137,12 +137,12 @@ Partial Public Class frmTAPunto
             If cTAPunto.Componente Then
                 txtMonto.Text = CNumFto(cTAPunto.Monto, 2)
                 Select Case cTAPunto.Operacion
-                    Case TAPunto.TIPO_OPERACION.OpConsulta : optConsulta.Checked = True
-                    Case TAPunto.TIPO_OPERACION.OpAcreditar : optAcreditar.Checked = True
-                    Case TAPunto.TIPO_OPERACION.OpDevAcred : optDevAcreditar.Checked = True
-                    Case TAPunto.TIPO_OPERACION.OpCanjePto : optCanjePto.Checked = True
-                    Case TAPunto.TIPO_OPERACION.OpDevCanjePto : optDevCanjePto.Checked = True
-                    Case TAPunto.TIPO_OPERACION.OpCierre : optCierre.Checked = True
+                    Case TAPunto.TIPO_OPERACION.ConsultaTarjeta : optConsulta.Checked = True
+                    Case TAPunto.TIPO_OPERACION.AcreditarPunto : optAcreditar.Checked = True
+                    Case TAPunto.TIPO_OPERACION.DevAcreditarPunto : optDevAcreditar.Checked = True
+                    Case TAPunto.TIPO_OPERACION.CanjePunto : optCanjePto.Checked = True
+                    Case TAPunto.TIPO_OPERACION.DevCanjePunto : optDevCanjePto.Checked = True
+                    Case TAPunto.TIPO_OPERACION.Cierre : optCierre.Checked = True
                 End Select
             Else
                 txtMonto.Text = CNumFto(0, 2)
@@ -373,12 +373,12 @@ Partial Public Class frmTAPunto
         ' OpAnulCanje selects the redemption-refund option. OpAnulAcred selects no option here but
         ' does run the accrual-refund handler below.
         Select Case cTAPunto.Operacion
-            Case TAPunto.TIPO_OPERACION.OpCanjePto : optCanjePto.Checked = True
-            Case TAPunto.TIPO_OPERACION.OpAnulCanje, TAPunto.TIPO_OPERACION.OpDevCanjePto : optDevCanjePto.Checked = True
-            Case TAPunto.TIPO_OPERACION.OpConsulta : optConsulta.Checked = True
-            Case TAPunto.TIPO_OPERACION.OpAcreditar : optAcreditar.Checked = True
-            Case TAPunto.TIPO_OPERACION.OpDevAcred : optDevAcreditar.Checked = True
-            Case TAPunto.TIPO_OPERACION.OpCierre : optCierre.Checked = True
+            Case TAPunto.TIPO_OPERACION.CanjePunto : optCanjePto.Checked = True
+            Case TAPunto.TIPO_OPERACION.AnulCanjePunto, TAPunto.TIPO_OPERACION.DevCanjePunto : optDevCanjePto.Checked = True
+            Case TAPunto.TIPO_OPERACION.ConsultaTarjeta : optConsulta.Checked = True
+            Case TAPunto.TIPO_OPERACION.AcreditarPunto : optAcreditar.Checked = True
+            Case TAPunto.TIPO_OPERACION.DevAcreditarPunto : optDevAcreditar.Checked = True
+            Case TAPunto.TIPO_OPERACION.Cierre : optCierre.Checked = True
         End Select
         gpbOperacion.Enabled = cTAPunto.ModificarOperacion
 
@@ -395,11 +395,11 @@ Partial Public Class frmTAPunto
         ' Handlers are called directly because setting Checked to the value it already has raises
         ' no CheckedChanged. A query calls no handler here.
         Select Case cTAPunto.Operacion
-            Case TAPunto.TIPO_OPERACION.OpAcreditar : optAcreditar_CheckedChanged(Nothing, Nothing)
-            Case TAPunto.TIPO_OPERACION.OpAnulAcred, TAPunto.TIPO_OPERACION.OpDevAcred : optDevAcreditar_CheckedChanged(Nothing, Nothing)
-            Case TAPunto.TIPO_OPERACION.OpCanjePto : optCanjePto_CheckedChanged(Nothing, Nothing)
-            Case TAPunto.TIPO_OPERACION.OpAnulCanje, TAPunto.TIPO_OPERACION.OpDevCanjePto : optDevCanjePto_CheckedChanged(Nothing, Nothing)
-            Case TAPunto.TIPO_OPERACION.OpCierre : optCierre_CheckedChanged(Nothing, Nothing)
+            Case TAPunto.TIPO_OPERACION.AcreditarPunto : optAcreditar_CheckedChanged(Nothing, Nothing)
+            Case TAPunto.TIPO_OPERACION.AnulAcreditarPunto, TAPunto.TIPO_OPERACION.DevAcreditarPunto : optDevAcreditar_CheckedChanged(Nothing, Nothing)
+            Case TAPunto.TIPO_OPERACION.CanjePunto : optCanjePto_CheckedChanged(Nothing, Nothing)
+            Case TAPunto.TIPO_OPERACION.AnulCanjePunto, TAPunto.TIPO_OPERACION.DevCanjePunto : optDevCanjePto_CheckedChanged(Nothing, Nothing)
+            Case TAPunto.TIPO_OPERACION.Cierre : optCierre_CheckedChanged(Nothing, Nothing)
         End Select
 
     End Sub

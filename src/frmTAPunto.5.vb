@@ -6,7 +6,6 @@ Partial Public Class frmTAPunto
     Inherits System.Windows.Forms.Form
 
     'Delegados y Variables
-    Public Delegate Sub SetTextCallback(ByVal Texto As String)
     'Libreria Local
     ''' <summary>
     ''' Enables the optional card fields according to the loaded card's parameters for the checked

@@ -12,7 +12,7 @@ Partial Class frmTAPunto
         Me.tbTAPunto = New System.Windows.Forms.TabPage
         Me.gpbTarjeta = New System.Windows.Forms.GroupBox
         Me.gpbMonto = New System.Windows.Forms.GroupBox
-        Me.txtMonto = New BrabetroWinControl.NadTextoNumero(Me.components)
+        Me.txtMonto = New Nad2010WinControl.NadTextoNumero(Me.components)
         Me.lblSimbolo = New System.Windows.Forms.Label
         Me.optDolares = New System.Windows.Forms.RadioButton
         Me.optPesos = New System.Windows.Forms.RadioButton
@@ -35,11 +35,11 @@ Partial Class frmTAPunto
         Me.lblFecha = New System.Windows.Forms.Label
         Me.Label7 = New System.Windows.Forms.Label
         Me.gpbDTarjeta = New System.Windows.Forms.GroupBox
-        Me.txtCI = New BrabetroWinControl.NadTextoNumero(Me.components)
-        Me.txtCVC = New BrabetroWinControl.NadTextoNumero(Me.components)
-        Me.txtVencimiento = New BrabetroWinControl.NadTextoNumero(Me.components)
-        Me.txtControl = New BrabetroWinControl.NadTextoNumero(Me.components)
-        Me.txtNroTarjeta = New BrabetroWinControl.NadTextoNumero(Me.components)
+        Me.txtCI = New Nad2010WinControl.NadTextoNumero(Me.components)
+        Me.txtCVC = New Nad2010WinControl.NadTextoNumero(Me.components)
+        Me.txtVencimiento = New Nad2010WinControl.NadTextoNumero(Me.components)
+        Me.txtControl = New Nad2010WinControl.NadTextoNumero(Me.components)
+        Me.txtNroTarjeta = New Nad2010WinControl.NadTextoNumero(Me.components)
         Me.Label5 = New System.Windows.Forms.Label
         Me.Label4 = New System.Windows.Forms.Label
         Me.Label3 = New System.Windows.Forms.Label
@@ -201,7 +201,7 @@ Partial Class frmTAPunto
         Me.txtMonto.TabIndex = 1
         Me.txtMonto.Text = "0.00"
         Me.txtMonto.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-        Me.txtMonto.TipoNumero = BrabetroWinControl.NadTextoNumero.eTipoNumero.SinSigno
+        Me.txtMonto.TipoNumero = Nad2010WinControl.NadTextoNumero.eTipoNumero.SinSigno
         '
         'lblSimbolo
         '
@@ -441,7 +441,7 @@ Partial Class frmTAPunto
         Me.txtCI.SeparadorMiles = False
         Me.txtCI.Size = New System.Drawing.Size(100, 24)
         Me.txtCI.TabIndex = 6
-        Me.txtCI.TipoNumero = BrabetroWinControl.NadTextoNumero.eTipoNumero.Natural
+        Me.txtCI.TipoNumero = Nad2010WinControl.NadTextoNumero.eTipoNumero.Natural
         '
         'txtCVC
         '
@@ -454,7 +454,7 @@ Partial Class frmTAPunto
         Me.txtCVC.SeparadorMiles = False
         Me.txtCVC.Size = New System.Drawing.Size(60, 24)
         Me.txtCVC.TabIndex = 5
-        Me.txtCVC.TipoNumero = BrabetroWinControl.NadTextoNumero.eTipoNumero.Natural
+        Me.txtCVC.TipoNumero = Nad2010WinControl.NadTextoNumero.eTipoNumero.Natural
         '
         'txtVencimiento
         '
@@ -466,7 +466,7 @@ Partial Class frmTAPunto
         Me.txtVencimiento.SeparadorMiles = False
         Me.txtVencimiento.Size = New System.Drawing.Size(60, 24)
         Me.txtVencimiento.TabIndex = 4
-        Me.txtVencimiento.TipoNumero = BrabetroWinControl.NadTextoNumero.eTipoNumero.Natural
+        Me.txtVencimiento.TipoNumero = Nad2010WinControl.NadTextoNumero.eTipoNumero.Natural
         '
         'txtControl
         '
@@ -479,7 +479,7 @@ Partial Class frmTAPunto
         Me.txtControl.SeparadorMiles = False
         Me.txtControl.Size = New System.Drawing.Size(60, 24)
         Me.txtControl.TabIndex = 3
-        Me.txtControl.TipoNumero = BrabetroWinControl.NadTextoNumero.eTipoNumero.Natural
+        Me.txtControl.TipoNumero = Nad2010WinControl.NadTextoNumero.eTipoNumero.Natural
         '
         'txtNroTarjeta
         '
@@ -491,7 +491,7 @@ Partial Class frmTAPunto
         Me.txtNroTarjeta.SeparadorMiles = False
         Me.txtNroTarjeta.Size = New System.Drawing.Size(195, 24)
         Me.txtNroTarjeta.TabIndex = 2
-        Me.txtNroTarjeta.TipoNumero = BrabetroWinControl.NadTextoNumero.eTipoNumero.Natural
+        Me.txtNroTarjeta.TipoNumero = Nad2010WinControl.NadTextoNumero.eTipoNumero.Natural
         '
         'Label5
         '
