@@ -2518,7 +2518,7 @@ SalirProceso:
             Exit Function
          End If
 
-         bRet = True
+         bRet = cLibPunto.ImprimirCierre(Empresa, Deposito, Caja, IdTarjeta, Moneda, Lote)
 
       Catch ex As Exception
          sCodRespuesta = "96"

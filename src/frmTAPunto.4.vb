@@ -123,12 +123,11 @@ Partial Public Class frmTAPunto
             End Select
 
             Me.cTAPunto.Modo = TAPunto.TIPO_MODOOPERACION.OnLinea
-            ' Modo is set to OnLinea just above, so every reply loaded here leaves the transaction
-            ' in online mode.
-            If Me.cTAPunto.Modo = TAPunto.TIPO_MODOOPERACION.OffLinea Then Me.cTAPunto.Modo = TAPunto.TIPO_MODOOPERACION.OffLinea
+            ' Modo "F" from the gateway marks an offline transaction, as in TAPunto.CargarRespuesta.
+            If drMen("Modo") = "F" Then Me.cTAPunto.Modo = TAPunto.TIPO_MODOOPERACION.OffLinea
             Me.cTAPunto.Hora = drMen("Hora")
             Me.cTAPunto.Fecha = drMen("Fecha")
-            Me.cTAPunto.Usuario = drMen("UsuCI")
+            Me.cTAPunto.UsuarioCI = drMen("UsuCI")
             Me.cTAPunto.NroTarjeta = drMen("NroTarjeta")
             Me.cTAPunto.Titular = drMen("Titular")
             ' Manual is true only when the field is exactly "1"; any other value, including "0",
