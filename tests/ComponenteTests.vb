@@ -2,17 +2,6 @@ Imports TAPuntoLCliente
 
 Public Class ComponenteTests
 
-    Private Shared Function Operar(ByVal t As TAPunto, ByVal Operacion As TAPunto.TIPO_OPERACION, Optional ByVal Monto As Decimal = 0, Optional ByVal Puntos As Decimal = 0,
-                                   Optional ByVal DocOriginal As String = "", Optional ByVal Nro As String = TARJETA) As Boolean
-        t.Operacion = Operacion
-        t.NroTarjeta = Nro
-        t.Vencimiento = "1230"
-        t.Monto = Monto
-        t.Puntos = Puntos
-        t.NroDocOriginal = DocOriginal
-        Return t.ProcesarTarjeta()
-    End Function
-
     <Fact>
     Public Sub Acreditacion_con_numero_tecleado_aprueba_y_su_voucher_muestra_numero_enmascarado()
         Dim oSrv = Preparar()

@@ -52,6 +52,18 @@ Public Module Entorno
         Return t
     End Function
 
+    ''' <summary>Sends one operation on a typed card number.</summary>
+    Public Function Operar(ByVal t As TAPunto, ByVal Operacion As TAPunto.TIPO_OPERACION, Optional ByVal Monto As Decimal = 0, Optional ByVal Puntos As Decimal = 0,
+                           Optional ByVal DocOriginal As String = "", Optional ByVal Nro As String = TARJETA) As Boolean
+        t.Operacion = Operacion
+        t.NroTarjeta = Nro
+        t.Vencimiento = "1230"
+        t.Monto = Monto
+        t.Puntos = Puntos
+        t.NroDocOriginal = DocOriginal
+        Return t.ProcesarTarjeta()
+    End Function
+
     ''' <summary>Raises a control's protected On... method, as a key press or a validation would.</summary>
     Public Sub Disparar(ByVal oCtl As Control, ByVal Metodo As String, ByVal Args As EventArgs)
         oCtl.GetType.GetMethod(Metodo, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {Args.GetType}, Nothing).Invoke(oCtl, {Args})
@@ -78,6 +90,7 @@ Public Class Guion
     Private ReadOnly oPasos As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
     Private WithEvents oReloj As New Timer With {.Interval = 50}
     Public ReadOnly Vistos As New List(Of String)
+    Private dLimite As Date
 
     Public Function Luego(ByVal Tipo As String, ByVal Accion As Action(Of Form)) As Guion
         oPasos.Enqueue(New KeyValuePair(Of String, Action(Of Form))(Tipo, Accion))
@@ -85,6 +98,7 @@ Public Class Guion
     End Function
 
     Public Sub Correr(ByVal Llamada As Action)
+        dLimite = Now.AddSeconds(60)
         oReloj.Start()
         Try
             Llamada()
@@ -97,6 +111,7 @@ Public Class Guion
     Private Sub oReloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles oReloj.Tick
         If oPasos.Count = 0 OrElse Application.OpenForms.Count = 0 Then Exit Sub
         Dim oForm As Form = Application.OpenForms(Application.OpenForms.Count - 1)
+        If Now > dLimite Then oForm.Close()
         If Not oForm.Visible Then Exit Sub
         If Vistos.Count = 0 OrElse Vistos(Vistos.Count - 1) <> oForm.GetType.Name Then Vistos.Add(oForm.GetType.Name)
         If oForm.GetType.Name <> oPasos.Peek.Key Then Exit Sub
