@@ -163,6 +163,7 @@ Public Class ComponenteTests
         t.Moneda = TAPunto.TIPO_MONEDA.Pesos
         Assert.True(Operar(t, TAPunto.TIPO_OPERACION.DevAcreditarPunto, 150D, 0, sAcred))
         Assert.Equal(TAPunto.TIPO_OPERACION.DevAcreditarPunto, t.Operacion)
+        Assert.Equal("2", t.Lote)
         t.Liberar()
         oSrv.Detener()
     End Sub
