@@ -58,6 +58,9 @@ Partial Public Class frmTAPunto
     End Sub
 
     Private Sub txtNroTarjeta_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtNroTarjeta.Validating
+        ' A disabled field holds a masked or swiped number, already validated; Mono validates every
+        ' field when the window closes, disabled ones too.
+        If Not txtNroTarjeta.Enabled Then Exit Sub
         Try
             ' This is cleared on every validation, even when the field is empty, so earlier card
             ' data does not carry over.
