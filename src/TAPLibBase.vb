@@ -3,7 +3,6 @@ Imports System.Data.Common
 Imports System.IO
 Imports System.Net.Sockets
 Imports System.Text
-Imports System.Threading
 
 Namespace Global.TAPuntoLCliente
 

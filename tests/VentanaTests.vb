@@ -91,6 +91,31 @@ Public Class VentanaTests
     End Sub
 
     <Fact>
+    Public Sub Ventana_acredita_con_tarjeta_deslizada()
+        Dim oSrv = Preparar()
+        Dim t = NuevoTAPunto(oSrv)
+        t.Componente = False
+        Dim v As New Dictionary(Of String, String)
+        EnVentana(t, Sub(w)
+            w.optAcreditar.Checked = True
+            w.txtMonto.Text = "150"
+            Responder("frmLeeTarjeta", Sub(f) Teclear(f, BANDA), Sub() Teclear(w.txtMonto, vbCr))
+            v("nro") = w.txtNroTarjeta.Text
+            w.txtCVC.Text = "123"
+            w.txtCI.Text = "12345678"
+            w.txtNroFactura.Text = "A000123"
+            w.txtCiUsu.Text = "87654321"
+            Responder("frmRespuesta", Sub(f) CType(f, frmRespuesta).cmdConfirmar.PerformClick(), Sub() w.cmdProcesar.PerformClick())
+            w.cmdCancelar.PerformClick()
+        End Sub)
+        Assert.Equal("604200******7890", v("nro"))
+        Dim dr = Sql("SELECT titular, puntos FROM transaccion").Rows(0)
+        Assert.Equal("PEREZ/JUAN", dr("titular"))
+        Assert.Equal(15D, CDec(dr("puntos")))
+        oSrv.Detener()
+    End Sub
+
+    <Fact>
     Public Sub Componente_con_concentrador_caido_acredita_fuera_de_linea_y_devuelve_la_CI_de_usuario_tecleada()
         Dim oSrv = Preparar(1)
         Dim t = NuevoTAPunto(oSrv)
