@@ -14,6 +14,7 @@ Module Ejemplo
         oTAPunto.Imprime = True
         oTAPunto.TipoImpDestino = TAPunto.TIPO_IMP_DESTINO.Texto
         oTAPunto.Comercio = "COMERCIO DE EJEMPLO"
+        oTAPunto.HabConfig = True
 
         If Not oTAPunto.IniciarComponente() Then
             Console.WriteLine(oTAPunto.CodRespuesta & " " & oTAPunto.Respuesta)

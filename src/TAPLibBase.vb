@@ -20,7 +20,7 @@ Namespace Global.TAPuntoLCliente
         Public Property Componente As Boolean
         Public Property ApWEB As Boolean
         Public Property ApBD As Boolean
-        Public Property HabConfig As Boolean = True
+        Public Property HabConfig As Boolean
         Public Property Servidor As String = ""
         Public Property BaseDato As String = ""
         Public Property Usuario As String = ""

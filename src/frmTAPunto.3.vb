@@ -370,7 +370,7 @@ Partial Public Class frmTAPunto
             optDolares.Enabled = cTAPunto.ModificarMoneda
         End If
 
-        ' OpAnulCanje selects the redemption-refund option. OpAnulAcred selects no option here but
+        ' AnulCanjePunto selects the redemption-refund option. AnulAcreditarPunto selects no option here but
         ' does run the accrual-refund handler below.
         Select Case cTAPunto.Operacion
             Case TAPunto.TIPO_OPERACION.CanjePunto : optCanjePto.Checked = True
