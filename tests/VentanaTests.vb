@@ -42,6 +42,10 @@ Public Class VentanaTests
         Disparar(w.txtNroTarjeta, "OnValidating", New CancelEventArgs)
         w.txtTitular.Text = "PEREZ JUAN"
         w.txtVencimiento.Text = "1230"
+        DatosPedidos(w)
+    End Sub
+
+    Private Sub DatosPedidos(ByVal w As frmTAPunto)
         w.txtCVC.Text = "123"
         w.txtCI.Text = "12345678"
         w.txtNroFactura.Text = "A000123"
@@ -101,10 +105,7 @@ Public Class VentanaTests
             w.txtMonto.Text = "150"
             Responder("frmLeeTarjeta", Sub(f) Teclear(f, BANDA), Sub() Teclear(w.txtMonto, vbCr))
             v("nro") = w.txtNroTarjeta.Text
-            w.txtCVC.Text = "123"
-            w.txtCI.Text = "12345678"
-            w.txtNroFactura.Text = "A000123"
-            w.txtCiUsu.Text = "87654321"
+            DatosPedidos(w)
             Responder("frmRespuesta", Sub(f) CType(f, frmRespuesta).cmdConfirmar.PerformClick(), Sub() w.cmdProcesar.PerformClick())
             w.cmdCancelar.PerformClick()
         End Sub)
