@@ -170,18 +170,22 @@ Namespace Global.TAPuntoLCliente
                 oNadDato = Nothing
                 Return False
             End Try
+            Dim oIntento As TcpClient
             SyncLock oBloqueo
-                If IsNothing(oCliente) Then
-                    oCliente = New TcpClient
-                    Dim oIntento As TcpClient = oCliente
-                    Dim sHost As String = IpDestino.Trim, nPuerto As Integer = PUERTO_GATEWAY
-                    If sHost.Contains(":") Then
-                        nPuerto = CInt(sHost.Substring(sHost.IndexOf(":") + 1))
-                        sHost = sHost.Substring(0, sHost.IndexOf(":"))
-                    End If
-                    oCliente.BeginConnect(sHost, nPuerto, Sub(ar) Conectado(oIntento, ar), Nothing)
-                End If
+                If Not IsNothing(oCliente) Then Return True
+                oIntento = New TcpClient
+                oCliente = oIntento
             End SyncLock
+            Try
+                Dim sHost As String = IpDestino.Trim, nPuerto As Integer = PUERTO_GATEWAY
+                If sHost.Contains(":") Then
+                    nPuerto = CInt(sHost.Substring(sHost.IndexOf(":") + 1))
+                    sHost = sHost.Substring(0, sHost.IndexOf(":"))
+                End If
+                oIntento.BeginConnect(sHost, nPuerto, Sub(ar) Conectado(oIntento, ar), Nothing)
+            Catch ex As Exception
+                Cerrar(oIntento)
+            End Try
             Return True
         End Function
 
