@@ -165,7 +165,7 @@ Namespace Global.TAPuntoLCliente
         ''' </summary>
         Public Function IniciarTAPunto() As Boolean
             Try
-                If Not NadDato.Abierta Then NadDato.Abrir()
+                NadDato.Abrir()
             Catch ex As Exception
                 oNadDato = Nothing
                 Return False

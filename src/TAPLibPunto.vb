@@ -143,12 +143,13 @@ Namespace Global.TAPuntoLCliente
             Dim bRetorna As Boolean = True
             Dim nPedido As Short = drMen("IDConcentrador")
             Dim sEmpresa As String = drMen("Empresa"), sCaja As String = drMen("Caja")
-            Const ABIERTAS As String = "FROM transaccion WHERE empresa = @p0 AND caja = @p1 AND idconcentrador = @p2 AND transaccion > 0 AND NOT cerrada"
+            Dim sGrupos() As String = {"'A','C'", "'D','G'", "'E','F'"}
+            Const ABIERTAS As String = " WHERE empresa = @p0 AND caja = @p1 AND idconcentrador = @p2 AND transaccion > 0 AND NOT cerrada"
 
             For Each drCon As DataRow In ConsultaConcentrador.Rows
                 If nPedido <> 0 AndAlso nPedido <> drCon("ConId") Then Continue For
                 Dim nCon As Short = drCon("ConId"), sCon As String = drCon("ConNombre")
-                Dim dtTra As DataTable = NadDato.Consulta("SELECT * " & ABIERTAS, sEmpresa, sCaja, nCon)
+                Dim dtTra As DataTable = NadDato.Consulta("SELECT * FROM transaccion" & ABIERTAS, sEmpresa, sCaja, nCon)
                 For i As Integer = 1 To dtTra.Rows.Count
                     RaiseEvent ProcesoTransaccion(sEmpresa, sCaja, sCon, dtTra.Rows(i - 1)("operacion"), i, dtTra.Rows.Count, "N6", "Procesando Transaccion " & i & " de " & dtTra.Rows.Count)
                 Next
@@ -163,7 +164,7 @@ Namespace Global.TAPuntoLCliente
                     Continue For
                 End If
 
-                NadDato.Ejecutar("UPDATE transaccion SET cerrada = true, lote = @p3 WHERE empresa = @p0 AND caja = @p1 AND idconcentrador = @p2 AND transaccion > 0 AND NOT cerrada", sEmpresa, sCaja, nCon, drMen("Lote"))
+                NadDato.Ejecutar("UPDATE transaccion SET cerrada = true, lote = @p3" & ABIERTAS, sEmpresa, sCaja, nCon, drMen("Lote"))
                 Dim oMonedas As New List(Of Short)
                 For Each drMon As DataRow In dtTra.DefaultView.ToTable(True, "moneda").Rows
                     oMonedas.Add(drMon("moneda"))
@@ -171,7 +172,6 @@ Namespace Global.TAPuntoLCliente
                 If oMonedas.Count = 0 Then oMonedas.Add(TAPunto.TIPO_MONEDA.Pesos)
                 For Each nMoneda As Short In oMonedas
                     Dim nTot(2) As Integer, nMonto(2) As Decimal
-                    Dim sGrupos() As String = {"'A','C'", "'D','G'", "'E','F'"}
                     For j As Integer = 0 To 2
                         Dim sFiltro As String = "moneda = " & nMoneda & " AND operacion IN (" & sGrupos(j) & ")"
                         nTot(j) = dtTra.Compute("Count(id)", sFiltro)

@@ -6,8 +6,6 @@ Namespace Global.TAPISOTXTNad
     ''' </summary>
     Public Class cTAPISOTXTNad
 
-        Public Const TABLA As String = "TAPunto"
-
         Private Shared ReadOnly Campos As Object(,) = {
             {"Empresa", GetType(String), ""}, {"Deposito", GetType(String), ""}, {"Caja", GetType(String), ""},
             {"Fecha", GetType(Date), Date.MinValue}, {"Hora", GetType(String), ""}, {"Modo", GetType(String), "L"},
@@ -30,7 +28,7 @@ Namespace Global.TAPISOTXTNad
         ''' <summary>A new row of a new table, every field at its default.</summary>
         Public Function CrearEstructura() As DataRow
             Dim ds As New DataSet("TAPISOTXT")
-            Dim dt As DataTable = ds.Tables.Add(TABLA)
+            Dim dt As DataTable = ds.Tables.Add("TAPunto")
             For i As Integer = 0 To Campos.GetUpperBound(0)
                 dt.Columns.Add(CStr(Campos(i, 0)), CType(Campos(i, 1), Type)).DefaultValue = Campos(i, 2)
             Next

@@ -14,18 +14,8 @@ Namespace Nad2010Dato
             oCnx = New NpgsqlConnection(StringConexion)
         End Sub
 
-        Public ReadOnly Property Abierta As Boolean
-            Get
-                Return oCnx.State = ConnectionState.Open
-            End Get
-        End Property
-
         Public Sub Abrir()
-            If Not Abierta Then oCnx.Open()
-        End Sub
-
-        Public Sub Cerrar()
-            oCnx.Close()
+            If oCnx.State <> ConnectionState.Open Then oCnx.Open()
         End Sub
 
         Private Function Comando(ByVal Sql As String, ByVal Valores() As Object) As NpgsqlCommand
