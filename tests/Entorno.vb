@@ -19,7 +19,7 @@ Public Module Entorno
         Return File.ReadAllText(Path.Combine(sDir, Ruta))
     End Function
 
-    ''' <summary>Rebuilds the schema with the sample rows, runs the extra SQL and starts a gateway.</summary>
+    ''' <summary>Rebuilds the schema with the sample rows and starts a gateway.</summary>
     Public Function Preparar(ByVal ParamArray Inalcanzables() As Short) As Gateway.Servidor
         Using oBD As New Nad2010Dato.NadDato(CadenaBD)
             oBD.Ejecutar("DROP SCHEMA public CASCADE; CREATE SCHEMA public;" & Archivo("src/db/schema.sql") & Archivo("example/ejemplo.sql"))
