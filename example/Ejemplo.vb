@@ -1,6 +1,7 @@
 ' The host's part: what a point-of-sale program does with the component. It takes the database
-' connection string and the gateway's "host:port", credits points on a typed card, prints the
-' voucher's text and then opens the terminal window.
+' connection string, the gateway's "host:port", the store, its branch and the register, opens the
+' terminal window as a component (one operation, whose result comes back to the host) and, once
+' the window is closed, prints that result.
 Module Ejemplo
 
     <STAThread>
@@ -8,28 +9,17 @@ Module Ejemplo
         Dim oTAPunto As New TAPunto
         oTAPunto.StringConexion = Args(0)
         oTAPunto.DireccionIP = Args(1)
-        oTAPunto.Empresa = "EMP1"
-        oTAPunto.Deposito = "1"
-        oTAPunto.Caja = "1"
-        oTAPunto.Imprime = True
-        oTAPunto.TipoImpDestino = TAPunto.TIPO_IMP_DESTINO.Texto
-        oTAPunto.Comercio = "COMERCIO DE EJEMPLO"
+        oTAPunto.Empresa = Args(2)
+        oTAPunto.Deposito = Args(3)
+        oTAPunto.Caja = Args(4)
         oTAPunto.HabConfig = True
-
-        If Not oTAPunto.IniciarComponente() Then
-            Console.WriteLine(oTAPunto.CodRespuesta & " " & oTAPunto.Respuesta)
-            Exit Sub
-        End If
-
-        oTAPunto.Operacion = TAPunto.TIPO_OPERACION.AcreditarPunto
-        oTAPunto.NroTarjeta = "6042001234567890"
-        oTAPunto.Vencimiento = "1230"
-        oTAPunto.Monto = 150D
-        oTAPunto.ProcesarTarjeta()
-        Console.WriteLine(oTAPunto.CodRespuesta & " " & oTAPunto.Respuesta & " - Puntos: " & oTAPunto.Puntos)
-        If oTAPunto.ImprimirTransaccion() Then Console.WriteLine(oTAPunto.TextoImpresion)
+        oTAPunto.Componente = True
 
         oTAPunto.RealizarConsulta()
+
+        Console.WriteLine("Aprobado: " & oTAPunto.Aprobado)
+        Console.WriteLine("Respuesta: " & oTAPunto.CodRespuesta & " " & oTAPunto.Respuesta)
+        Console.WriteLine("TransPunto: " & oTAPunto.TransPunto & " - Puntos: " & oTAPunto.Puntos)
         oTAPunto.Liberar()
     End Sub
 

@@ -1,5 +1,5 @@
 -- Sample data for the example and the tests: two concentrators, their card types, every card
--- parameter on for store EMP1 / 000001, register 001 (stripe reader) and register 009 (PIN pad).
+-- parameter on for store EMP1 / 000001, register 001 (keyboard card reader) and register 009 (PIN pad).
 INSERT INTO concentrador (conid, connombre) VALUES (1, 'PUNTOS URUGUAY'), (2, 'PUNTOS REGIONAL');
 INSERT INTO tarjeta (tarid, conid, tarnombre, tarprefijo) VALUES
     (1, 1, 'TARJETA PUNTO', '6042'), (2, 1, 'PUNTO ORO', '604299'), (3, 2, 'PUNTO REGIONAL', '6043');

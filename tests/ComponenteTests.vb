@@ -67,6 +67,10 @@ Public Class ComponenteTests
         Assert.True(w.ProcesarTarjeta(), w.Respuesta)
         Assert.Equal(0, Sql("SELECT id FROM caja_lectura").Rows.Count)
 
+        w.BandaTarjetaId = nId
+        Assert.False(w.ProcesarTarjeta())
+        Assert.Contains("ERROR - Registro de Banda Tarjeta NO Vigente", w.Respuesta)
+
         w.TrackII = "6042001234567890=3012101"
         w.Operacion = TAPunto.TIPO_OPERACION.ConsultaTarjeta
         Assert.True(w.ProcesarTarjeta(), w.Respuesta)
@@ -78,7 +82,7 @@ Public Class ComponenteTests
     End Sub
 
     <Fact>
-    Public Sub ProcesarTarjeta_rechaza_tarjeta_desconocida_ingreso_manual_no_permitido_y_gateway_caido()
+    Public Sub ProcesarTarjeta_rechaza_tarjeta_desconocida_ingreso_manual_no_permitido_empresa_vacia_y_gateway_caido()
         Dim oSrv = Preparar()
         Dim t = NuevoTAPunto(oSrv)
         Assert.False(Operar(t, TAPunto.TIPO_OPERACION.AcreditarPunto, 10D, Nro:="9999001234567890"))
@@ -88,10 +92,46 @@ Public Class ComponenteTests
         Assert.False(Operar(t, TAPunto.TIPO_OPERACION.AcreditarPunto, 10D))
         Assert.Contains("Ingreso Manual No Permitido", t.Respuesta)
 
+        t.Empresa = ""
+        Assert.False(Operar(t, TAPunto.TIPO_OPERACION.ConsultaTarjeta))
+        Assert.Contains("Debe de Ingresar Código de Empresa", t.Respuesta)
+        t.Empresa = "EMP1"
+
         oSrv.Detener()
         Assert.False(Operar(t, TAPunto.TIPO_OPERACION.ConsultaTarjeta))
         Assert.Equal("96", t.CodRespuesta)
         Assert.Equal(0, Sql("SELECT id FROM transaccion").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ProcesarTarjeta_lee_banda_de_un_track_y_rechaza_banda_track_II_y_vencimiento_mal_formados()
+        Dim oSrv = Preparar()
+        Dim t = NuevoTAPunto(oSrv)
+        t.Operacion = TAPunto.TIPO_OPERACION.ConsultaTarjeta
+        t.BandaTarjeta = ";6042001234567890=3012101?" & vbCr
+        Assert.True(t.ProcesarTarjeta(), t.Respuesta)
+        Assert.Equal(TAPunto.TIPO_MODOLECTURA.LecBANDA, t.ModoLectura)
+
+        t.BandaTarjeta = "%BPEREZ?" & vbCr
+        Assert.False(t.ProcesarTarjeta())
+        Assert.Contains("ERROR - Banda Magnetica no Valida", t.Respuesta)
+        t.TrackII = "6042001234567890"
+        Assert.False(t.ProcesarTarjeta())
+        Assert.Contains("ERROR - TrackII Incorrecto", t.Respuesta)
+
+        For Each v In {({"", "Falta Especificar Fecha"}), ({"1330", "Mal Especificado Mes"}), ({"12A0", "Mal Especificada Fecha"})}
+            t.NroTarjeta = TARJETA
+            t.Vencimiento = v(0)
+            Assert.False(t.ProcesarTarjeta())
+            Assert.Contains(v(1), t.Respuesta)
+        Next
+        ' A well-formed expiry that has passed is the gateway's to refuse.
+        t.NroTarjeta = TARJETA
+        t.Vencimiento = "0120"
+        Assert.False(t.ProcesarTarjeta())
+        Assert.Equal("54", t.CodRespuesta)
+        Assert.Equal(0, Sql("SELECT id FROM transaccion").Rows.Count)
+        oSrv.Detener()
     End Sub
 
     <Fact>

@@ -1,7 +1,11 @@
 #!/bin/bash
-# Starts PostgreSQL on this machine (as root) and makes the role and database that the tests and
-# the example use: tapunto / tapunto.
+# Installs what a new machine lacks (Mono, Xvfb, PostgreSQL), starts PostgreSQL on this machine (as
+# root) and makes the role and database that the tests and the example use: tapunto / tapunto.
 set -e
+if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command -v xauth >/dev/null || ! command -v pg_ctlcluster >/dev/null; then
+    apt-get update
+    DEBIAN_FRONTEND=noninteractive apt-get install -y mono-devel xvfb xauth postgresql
+fi
 pg_ctlcluster "$(ls /etc/postgresql | sort -n | tail -1)" main start 2>/dev/null || true
 psql_pg() { su postgres -c "psql -tAqc \"$1\""; }
 [ "$(psql_pg "SELECT 1 FROM pg_roles WHERE rolname = 'tapunto'")" = 1 ] || psql_pg "CREATE ROLE tapunto LOGIN PASSWORD 'tapunto'"
