@@ -120,15 +120,11 @@ Public Class ComponenteTests
         Assert.Contains("ERROR - TrackII Incorrecto", t.Respuesta)
 
         For Each v In {({"", "Falta Especificar Fecha"}), ({"1330", "Mal Especificado Mes"}), ({"12A0", "Mal Especificada Fecha"})}
-            t.NroTarjeta = TARJETA
-            t.Vencimiento = v(0)
-            Assert.False(t.ProcesarTarjeta())
+            Assert.False(Operar(t, TAPunto.TIPO_OPERACION.ConsultaTarjeta, Vencimiento:=v(0)))
             Assert.Contains(v(1), t.Respuesta)
         Next
         ' A well-formed expiry that has passed is the gateway's to refuse.
-        t.NroTarjeta = TARJETA
-        t.Vencimiento = "0120"
-        Assert.False(t.ProcesarTarjeta())
+        Assert.False(Operar(t, TAPunto.TIPO_OPERACION.ConsultaTarjeta, Vencimiento:="0120"))
         Assert.Equal("54", t.CodRespuesta)
         Assert.Equal(0, Sql("SELECT id FROM transaccion").Rows.Count)
         oSrv.Detener()

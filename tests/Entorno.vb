@@ -54,10 +54,11 @@ Public Module Entorno
 
     ''' <summary>Sends one operation on a typed card number.</summary>
     Public Function Operar(ByVal t As TAPunto, ByVal Operacion As TAPunto.TIPO_OPERACION, Optional ByVal Monto As Decimal = 0, Optional ByVal Puntos As Decimal = 0,
-                           Optional ByVal DocOriginal As String = "", Optional ByVal Nro As String = TARJETA) As Boolean
+                           Optional ByVal DocOriginal As String = "", Optional ByVal Nro As String = TARJETA,
+                           Optional ByVal Vencimiento As String = "1230") As Boolean
         t.Operacion = Operacion
         t.NroTarjeta = Nro
-        t.Vencimiento = "1230"
+        t.Vencimiento = Vencimiento
         t.Monto = Monto
         t.Puntos = Puntos
         t.NroDocOriginal = DocOriginal

@@ -141,11 +141,7 @@ Public Class VentanaTests
     Public Sub Cierre_en_la_ventana_muestra_su_progreso_cierra_el_lote_y_sin_gateway_deja_la_conexion_cerrada()
         Dim oSrv = Preparar()
         Dim t = NuevoTAPunto(oSrv)
-        t.Operacion = TAPunto.TIPO_OPERACION.AcreditarPunto
-        t.NroTarjeta = TARJETA
-        t.Vencimiento = "1230"
-        t.Monto = 150D
-        Assert.True(t.ProcesarTarjeta(), t.Respuesta)
+        Assert.True(Operar(t, TAPunto.TIPO_OPERACION.AcreditarPunto, 150D), t.Respuesta)
         t.Componente = False
         Dim lTextos As New List(Of String)
         Dim v As New Dictionary(Of String, String)
