@@ -69,6 +69,10 @@ Namespace Global.TAPuntoLCliente
         End Sub
 
         Public Sub GuardarRegistro()
+            ' Kept in the form that TAPunto's setters give: "EMP1", "000001", "001".
+            Empresa = Mid(Empresa, 1, 6)
+            Deposito = Mid(Format(Val(Deposito), "000000"), 1, 6)
+            Caja = Mid(Format(Val(Caja), "000"), 1, 3)
             SaveSetting(APLICACION, "Config", "Empresa", Empresa)
             SaveSetting(APLICACION, "Config", "Deposito", Deposito)
             SaveSetting(APLICACION, "Config", "Caja", Caja)

@@ -1483,6 +1483,8 @@ Salir:
 
             sTarjeta = cLibLeer.ParTarjeta.Nombre
             nIdTarjeta = cLibLeer.ParTarjeta.IdTarjeta
+            sTitular = cLibLeer.Titular
+            sNroTarjeta = cLibLeer.NroTarjeta
 
             cLibLeer.LecturaBanda = True
             cLibLeer.BandaTarjetaId = cLibPunto.GrabarCajaLectura(cLibLeer.BandaTarjeta)

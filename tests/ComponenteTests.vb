@@ -19,7 +19,7 @@ Public Class ComponenteTests
     End Sub
 
     <Fact>
-    Public Sub Consulta_canje_y_devoluciones_siguen_la_respuesta_del_gateway()
+    Public Sub Consulta_canje_devoluciones_y_anulaciones_siguen_la_respuesta_del_gateway()
         Dim oSrv = Preparar()
         Dim t = NuevoTAPunto(oSrv)
         Assert.True(Operar(t, TAPunto.TIPO_OPERACION.AcreditarPunto, 150D))
@@ -40,6 +40,17 @@ Public Class ComponenteTests
         Assert.True(Operar(t, TAPunto.TIPO_OPERACION.DevAcreditarPunto, 150D, 0, sAcred))
         Assert.Equal(TAPunto.TIPO_OPERACION.AnulAcreditarPunto, t.Operacion)
         Assert.Equal("E", Sql("SELECT operacion FROM transaccion ORDER BY id DESC LIMIT 1").Rows(0)(0))
+
+        ' An annulment asked for directly, once.
+        Assert.True(Operar(t, TAPunto.TIPO_OPERACION.AcreditarPunto, 150D))
+        sAcred = t.TransPunto
+        Assert.True(Operar(t, TAPunto.TIPO_OPERACION.AnulAcreditarPunto, 150D, 0, sAcred), t.Respuesta)
+        Assert.Equal(TAPunto.TIPO_OPERACION.AnulAcreditarPunto, t.Operacion)
+        Assert.Equal("E", Sql("SELECT operacion FROM transaccion ORDER BY id DESC LIMIT 1").Rows(0)(0))
+        Assert.True(Operar(t, TAPunto.TIPO_OPERACION.ConsultaTarjeta))
+        Assert.Equal(0D, t.Puntos)
+        Assert.False(Operar(t, TAPunto.TIPO_OPERACION.AnulAcreditarPunto, 150D, 0, sAcred))
+        Assert.Equal("94", t.CodRespuesta)
         oSrv.Detener()
     End Sub
 

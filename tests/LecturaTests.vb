@@ -3,15 +3,21 @@ Imports System.IO
 Public Class LecturaTests
 
     <Fact>
-    Public Sub LeerTarjeta_con_banda_tecleada_devuelve_tarjeta_y_su_id()
+    Public Sub LeerTarjeta_con_banda_tecleada_devuelve_tarjeta_su_id_numero_y_titular()
         Dim oSrv = Preparar()
         Dim t = NuevoTAPunto(oSrv)
         Dim bLeida As Boolean
-        Dim g As New Guion
-        g.Luego("frmLeeTarjeta", Sub(f) Teclear(f, BANDA)).Correr(Sub() bLeida = t.LeerTarjeta())
+        Call New Guion().Luego("frmLeeTarjeta", Sub(f) Teclear(f, BANDA)).Correr(Sub() bLeida = t.LeerTarjeta())
         Assert.True(bLeida, t.Respuesta)
         Assert.Equal("TARJETA PUNTO", t.Tarjeta)
         Assert.Equal(1S, t.IdTarjeta)
+        Assert.Equal("604200******7890", t.NroTarjeta)
+        Assert.Equal("PEREZ/JUAN", t.Titular)
+        Call New Guion().Luego("frmLeeTarjeta", Sub(f) Teclear(f, BANDA.Replace("6042001234567890", "6042991111222233").Replace("PEREZ/JUAN", "GOMEZ/LUIS"))).Correr(Sub() bLeida = t.LeerTarjeta())
+        Assert.True(bLeida, t.Respuesta)
+        Assert.Equal("PUNTO ORO", t.Tarjeta)
+        Assert.Equal("604299******2233", t.NroTarjeta)
+        Assert.Equal("GOMEZ/LUIS", t.Titular)
         oSrv.Detener()
     End Sub
 

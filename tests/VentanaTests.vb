@@ -95,7 +95,7 @@ Public Class VentanaTests
     End Sub
 
     <Fact>
-    Public Sub Ventana_acredita_con_tarjeta_deslizada()
+    Public Sub Ventana_acredita_con_tarjeta_deslizada_y_la_consulta_muestra_el_saldo()
         Dim oSrv = Preparar()
         Dim t = NuevoTAPunto(oSrv)
         t.Componente = False
@@ -107,9 +107,16 @@ Public Class VentanaTests
             v("nro") = w.txtNroTarjeta.Text
             DatosPedidos(w)
             Responder("frmRespuesta", Sub(f) CType(f, frmRespuesta).cmdConfirmar.PerformClick(), Sub() w.cmdProcesar.PerformClick())
+            w.optConsulta.Checked = True
+            TeclearTarjeta(w)
+            Responder("frmRespuesta", Sub(f)
+                v("saldo") = CType(f, frmRespuesta).lblRespuesta.Text
+                f.Close()
+            End Sub, Sub() w.cmdProcesar.PerformClick())
             w.cmdCancelar.PerformClick()
         End Sub)
         Assert.Equal("604200******7890", v("nro"))
+        Assert.EndsWith("Saldo: 15 Puntos", v("saldo"))
         Dim dr = Sql("SELECT titular, puntos FROM transaccion").Rows(0)
         Assert.Equal("PEREZ/JUAN", dr("titular"))
         Assert.Equal(15D, CDec(dr("puntos")))
@@ -176,8 +183,8 @@ Public Class VentanaTests
         EnVentana(t, Sub(w)
             w.TabTAP.SelectedTab = w.tbConfig
             w.txtEmpresa.Text = "EMP1"
-            w.txtDeposito.Text = "000001"
-            w.txtCaja.Text = "001"
+            w.txtDeposito.Text = "1"
+            w.txtCaja.Text = "9"
             w.txtDireccionIP.Text = "127.0.0.1:" & oSrv.Puerto
             Responder("frmCxBD", Sub(f)
                 Dim c = CType(f, frmCxBD)
@@ -193,6 +200,7 @@ Public Class VentanaTests
             ' label through Invoke.
             w.cmdActualizar.PerformClick()
             v("cerrada") = w.lblConexion.Text
+            v("guardados") = w.txtDeposito.Text & " " & w.txtCaja.Text
             For i As Integer = 1 To 100
                 If w.lblConexion.Text <> v("cerrada") Then Exit For
                 Application.DoEvents()
@@ -215,8 +223,10 @@ Public Class VentanaTests
         Assert.Equal(sUDL, v("ruta"))
         Assert.Equal("Conexión Cerrada", v("cerrada"))
         Assert.Equal("Conexión Establecida", v("establecida"))
+        Assert.Equal("000001 009", v("guardados"))
         Assert.Equal(sUDL, t2.RutaUDL)
         Assert.True(t2.IniciarComponente(), t2.Respuesta)
+        Assert.Equal(7, t2.PPPuerto)
         Assert.Equal("COMERCIO VENTANA", t2.Comercio)
         Assert.Equal("210000000011", t2.RucComercio)
         Assert.Equal(2S, t2.Copias)

@@ -1,7 +1,10 @@
 ' Stands in for the points gateway server: it answers each request row of cTAPISOTXTNad (its
 ' DataSet written as XML with its schema, framed with BinaryWriter.Write(String)) with the same row
 ' filled in, keeping for its run the cards' balances, each concentrator's open lot with its
-' transactions, and the offline transactions waiting for confirmation.
+' transactions, and the offline transactions waiting for confirmation. A query (V) answers the
+' balance in Puntos and in TextoAdicional; a return or annulment (D, G, E, F) reverses NroDocOriginal
+' of the same card and answers as the annulment (E, F) while the original is in its open lot, else
+' as the return (D, G).
 
 Public Class Servidor
 
@@ -129,7 +132,7 @@ Public Class Servidor
         Dim sOpe As String = CStr(dr("Operacion"))
         Dim bInalcanzable As Boolean = lInalcanzables.Contains(CShort(dr("IDConcentrador")))
         Select Case sOpe
-            Case "V", "A", "C", "D", "G"
+            Case "V", "A", "C", "D", "G", "E", "F"
                 If Vencida(CStr(dr("Vencimiento"))) Then
                     Rechazar(dr, "54", "Tarjeta Vencida")
                 ElseIf sOpe = "V" AndAlso bInalcanzable Then
@@ -152,7 +155,7 @@ Public Class Servidor
         End Select
     End Sub
 
-    ''' <summary>V, A, C, D and G done online (also the confirmation of an offline one).</summary>
+    ''' <summary>V, A, C, D, G, E and F done online (also the confirmation of an offline one).</summary>
     Private Sub Procesar(ByVal dr As DataRow)
         Dim sOpe As String = CStr(dr("Operacion"))
         Dim sTarjeta As String = CStr(dr("NroTarjeta"))
@@ -164,6 +167,7 @@ Public Class Servidor
         Select Case sOpe
             Case "V"
                 dr("Puntos") = nSaldo
+                dr("TextoAdicional") = "Saldo: " & CStr(nSaldo) & " Puntos"
                 Aprobar(dr, "Aprobada")
             Case "A"
                 nPuntos = Math.Floor(nMonto / 10)
@@ -179,20 +183,21 @@ Public Class Servidor
                 End If
                 dSaldos(sTarjeta) = nSaldo - nPuntos
                 Registrar(dr, "C", nPuntos)
-            Case "D", "G"
-                ' The original must be an accrual (D) or redemption (G) of the same card.
+            Case "D", "G", "E", "F"
+                ' The original must be an accrual (D, E) or redemption (G, F) of the same card.
+                Dim bAcred As Boolean = (sOpe = "D" OrElse sOpe = "E")
                 Dim nNro As Integer = CInt(Val(CStr(dr("NroDocOriginal"))))
                 Dim Ori As Transaccion = lTransacciones.Find(Function(t) t.Numero = nNro)
-                If Ori Is Nothing OrElse Ori.NroTarjeta <> sTarjeta OrElse Ori.Operacion <> If(sOpe = "D", "A", "C") Then
+                If Ori Is Nothing OrElse Ori.NroTarjeta <> sTarjeta OrElse Ori.Operacion <> If(bAcred, "A", "C") Then
                     Rechazar(dr, "25", "Transaccion Original Inexistente")
                 ElseIf Ori.Reversada Then
                     Rechazar(dr, "94", "Transaccion Original Ya Revertida")
                 Else
                     Ori.Reversada = True
-                    dSaldos(sTarjeta) = nSaldo + If(sOpe = "D", -Ori.Puntos, Ori.Puntos)
+                    dSaldos(sTarjeta) = nSaldo + If(bAcred, -Ori.Puntos, Ori.Puntos)
                     dr("Monto") = Ori.Monto
-                    ' Still in its open lot: the reversal becomes the annulment.
-                    If Ori.Lote = LoteAbierto(Ori.Concentrador) Then sOpe = If(sOpe = "D", "E", "F")
+                    ' Still in its open lot the reversal is the annulment (E, F), else the return (D, G).
+                    If Ori.Lote = LoteAbierto(Ori.Concentrador) Then sOpe = If(bAcred, "E", "F") Else sOpe = If(bAcred, "D", "G")
                     Registrar(dr, sOpe, Ori.Puntos)
                 End If
         End Select
