@@ -546,7 +546,8 @@ Class TAPLeerTarjeta
         Dim oPP As PinPad.cPinPadXPI
         Try
             ' The pad is contacted only after a chip read, and replacing oTagID makes LecturaCHIP
-            ' False afterwards. An exception from the pad is swallowed and skips LimpiarBanda.
+            ' False afterwards. An exception from the pad is swallowed; the card data is cleared
+            ' all the same.
             If Not IsNothing(oTagID) Then
                 If oTagID.LecturaCHIP = True Then
                     oPP = New PinPad.cPinPadXPI
@@ -556,8 +557,9 @@ Class TAPLeerTarjeta
                     oTagID = New cTagID
                 End If
             End If
-            LimpiarBanda()
         Catch ex As Exception
+        Finally
+            LimpiarBanda()
         End Try
     End Sub
 

@@ -1474,6 +1474,7 @@ Salir:
          fLee.ShowDialog()
 
          nOpe = DevuelveValorBanda(fLee.Proceso.ToUpper, fLee.Banda, fLee.PPad, sError)
+         fLee.Dispose()
 
          ' A failed read is raised so the Catch clears state and reports "96". ESCAPE (3) returns
          ' False with code "99" and an empty message.
@@ -1545,6 +1546,7 @@ Salir:
          fProceso = New frmTAPunto
          fProceso.CargarLib(Me, cLibPunto, cLibBase, cLibLeer)
          fProceso.ShowDialog()
+         fProceso.Dispose()
 
          If nOperacion = TIPO_OPERACION.ConsultaTarjeta Then
             cLibLeer.PerBanda = True

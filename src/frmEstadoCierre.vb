@@ -177,7 +177,7 @@ Public Class frmEstadoCierre
 
 
         Catch ex As Exception
-
+            MsgBox(ex.GetBaseException.Message, MsgBoxStyle.Exclamation)
         Finally
 
             ' Exit is enabled once the settlement has been attempted, even if it threw, so the

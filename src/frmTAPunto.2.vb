@@ -210,6 +210,7 @@ Partial Public Class frmTAPunto
         If Not oEdiUDL.txtNomArch.Text.Trim = "" Then
             txtRutaUDL.Text = oEdiUDL.txtNomArch.Text.Trim
         End If
+        oEdiUDL.Dispose()
     End Sub
 
     Private Sub optCierre_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCierre.CheckedChanged
@@ -457,6 +458,7 @@ Partial Public Class frmTAPunto
             End If
 
         Catch ex As Exception
+            MsgBox("ERROR al Cargar Formulario - " & ex.GetBaseException.Message, MsgBoxStyle.Critical, Application.ProductName)
         End Try
     End Sub
 

@@ -46,6 +46,7 @@ Partial Public Class frmTAPunto
                 vProceso = fLT.Proceso.ToUpper
                 Mensaje = fLT.Banda
                 lPPad = fLT.PPad
+                fLT.Dispose()
             Else
                 Mensaje = BandaTarjeta
                 ' Mensaje is emptied so no track text carries into the manual path.
@@ -573,12 +574,11 @@ Partial Public Class frmTAPunto
                     m("IDConcentrador") = CTShort(NroTarjeta)
                     m("Operacion") = "T"
 
-                    ' Handlers are attached only around the ProcesarCierre call.
+                    ' Handlers are attached only around the ProcesarCierre call; Finally removes them,
+                    ' even when it throws.
                     AddHandler cLibPunto.ProcesoTransaccion, AddressOf ProcesoTransaccion
                     AddHandler cLibPunto.ProcesoCierre, AddressOf ProcesoCierre
                     cLibPunto.ProcesarCierre(m)
-                    RemoveHandler cLibPunto.ProcesoTransaccion, AddressOf ProcesoTransaccion
-                    RemoveHandler cLibPunto.ProcesoCierre, AddressOf ProcesoCierre
 
                     lblICierre.Text = m("Respuesta")
                 Else
@@ -660,6 +660,8 @@ Partial Public Class frmTAPunto
                 m("Respuesta") = "ERROR al Procesar Transaccion - "
             End If
         Finally
+            RemoveHandler cLibPunto.ProcesoTransaccion, AddressOf ProcesoTransaccion
+            RemoveHandler cLibPunto.ProcesoCierre, AddressOf ProcesoCierre
             gpbITransaccion.Enabled = mbitransaccion
             gpbDTarjeta.Enabled = mbtarjeta
             gpbOperacion.Enabled = mboperacion

@@ -70,6 +70,7 @@ Partial Public Class frmTAPunto
                     End If
                     .StartPosition = FormStartPosition.CenterParent
                     .ShowDialog(Me)
+                    .Dispose()
                 End With
             End If
 
@@ -114,6 +115,8 @@ Partial Public Class frmTAPunto
                     Me.cTAPunto.Operacion = TAPunto.TIPO_OPERACION.AnulCanjePunto
                 Case "E"
                     Me.cTAPunto.Operacion = TAPunto.TIPO_OPERACION.AnulAcreditarPunto
+                Case "D"
+                    Me.cTAPunto.Operacion = TAPunto.TIPO_OPERACION.DevAcreditarPunto
                 Case "A"
                     Me.cTAPunto.Operacion = TAPunto.TIPO_OPERACION.AcreditarPunto
                 Case "G"

@@ -43,6 +43,23 @@ Public Class CierreTests
     End Sub
 
     <Fact>
+    Public Sub Cierre_que_falla_en_frmEstadoCierre_muestra_el_error()
+        Dim oSrv = Preparar()
+        Dim t = NuevoTAPunto(oSrv)
+        Assert.True(Operar(t, TAPunto.TIPO_OPERACION.AcreditarPunto, 150D), t.Respuesta)
+        Sql("DROP TABLE cierre")
+        t.IdConcentrador = 1
+        t.NoMostrarMensaje = False
+        Dim sMensaje As String = ""
+        Call New Guion().Luego("MessageBoxForm", Sub(f)
+                                                     sMensaje = Campo(Of String)(f, "msgbox_text")
+                                                     f.DialogResult = DialogResult.OK
+                                                 End Sub).Luego("frmEstadoCierre", Sub(f) Campo(Of Button)(f, "_cmdCancelar").PerformClick()).Correr(Sub() t.ProcesarCierre())
+        Assert.Contains("cierre", sMensaje)
+        oSrv.Detener()
+    End Sub
+
+    <Fact>
     Public Sub Cierre_a_concentrador_inalcanzable_falla_y_deja_abiertas_sus_transacciones()
         Dim oSrv = Preparar(2)
         Dim t = NuevoTAPunto(oSrv)

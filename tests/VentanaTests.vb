@@ -145,6 +145,27 @@ Public Class VentanaTests
     End Sub
 
     <Fact>
+    Public Sub Componente_devuelve_en_la_ventana_una_acreditacion_de_lote_cerrado()
+        Dim oSrv = Preparar()
+        Dim t = NuevoTAPunto(oSrv)
+        Assert.True(Operar(t, TAPunto.TIPO_OPERACION.AcreditarPunto, 150D), t.Respuesta)
+        Dim sDoc As String = t.TransPunto
+        t.IdConcentrador = 1
+        t.NoMostrarMensaje = True
+        Assert.True(t.ProcesarCierre(), t.Respuesta)
+        t.Operacion = TAPunto.TIPO_OPERACION.AcreditarPunto
+        EnVentana(t, Sub(w)
+            w.optDevAcreditar.Checked = True
+            w.txtDocOrg.Text = sDoc
+            TeclearTarjeta(w)
+            w.cmdProcesar.PerformClick()
+        End Sub)
+        Assert.True(t.Aprobado, t.Respuesta)
+        Assert.Equal(TAPunto.TIPO_OPERACION.DevAcreditarPunto, t.Operacion)
+        oSrv.Detener()
+    End Sub
+
+    <Fact>
     Public Sub Cierre_en_la_ventana_muestra_su_progreso_cierra_el_lote_y_sin_gateway_deja_la_conexion_cerrada()
         Dim oSrv = Preparar()
         Dim t = NuevoTAPunto(oSrv)
