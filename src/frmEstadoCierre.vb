@@ -57,7 +57,7 @@ Public Class frmEstadoCierre
     End Sub
 
     Private Sub ProcesoCierre(ByVal Empresa As String, ByVal Caja As String, ByVal Tarjeta As String, ByVal Operacion As String, ByVal TotCompra As Integer, ByVal TotDevolucion As Integer, ByVal TotAnulacion As Integer, ByVal MontCompra As Decimal, ByVal MontDevolucion As Decimal, ByVal MontAnulacion As Decimal, ByVal CodProceso As String, ByVal Proceso As String)
-        Call MostrarCierre(Empresa, Caja, Tarjeta, TotCompra, TotDevolucion, TotAnulacion, System.Convert.ToDouble(MontCompra), System.Convert.ToDouble(MontDevolucion), System.Convert.ToDouble(MontAnulacion), CodProceso, Proceso)
+        Call MostrarCierre(Empresa, Caja, Tarjeta, TotCompra, TotDevolucion, TotAnulacion, MontCompra, MontDevolucion, MontAnulacion, CodProceso, Proceso)
     End Sub
 
     Private Sub ProcesoTransaccion(ByVal Empresa As String, ByVal Caja As String, ByVal Tarjeta As String, ByVal Operacion As String, ByVal TraProceso As Integer, ByVal TraTotal As Integer, ByVal CodProceso As String, ByVal Proceso As String)

@@ -56,7 +56,7 @@ Partial Public Class frmTAPunto
             ' Convert from the current cTAPunto.Moneda before it is overwritten below; the third
             ' argument is the target currency, 1 for dollars. Both the text and MontoTotal are
             ' rounded to 2 decimals.
-            txtMonto.Text = CNumFto(PasoImporte(CTDec((txtMonto.Text)), cTAPunto.Moneda, 1, cTAPunto.TipCamDolar), 2)
+            txtMonto.Text = CNumFto(PasoImporte(CTDec(txtMonto.Text), cTAPunto.Moneda, 1, cTAPunto.TipCamDolar), 2)
             cTAPunto.MontoTotal = CTDec(CNumFto(PasoImporte(cTAPunto.MontoTotal, cTAPunto.Moneda, 1, cTAPunto.TipCamDolar), 2))
             cTAPunto.Moneda = TAPunto.TIPO_MONEDA.Dolares
             txtMonto.Focus()
@@ -70,7 +70,7 @@ Partial Public Class frmTAPunto
             If bInicio = True Then Exit Sub
             ' Converts from the current cTAPunto.Moneda to pesos (target 0); Moneda must be
             ' updated only after both amounts are converted.
-            txtMonto.Text = CNumFto(PasoImporte(CTDec((txtMonto.Text)), cTAPunto.Moneda, 0, cTAPunto.TipCamDolar), 2)
+            txtMonto.Text = CNumFto(PasoImporte(CTDec(txtMonto.Text), cTAPunto.Moneda, 0, cTAPunto.TipCamDolar), 2)
             cTAPunto.MontoTotal = CTDec(CNumFto(PasoImporte(cTAPunto.MontoTotal, cTAPunto.Moneda, 0, cTAPunto.TipCamDolar), 2))
             cTAPunto.Moneda = TAPunto.TIPO_MONEDA.Pesos
             txtMonto.Focus()

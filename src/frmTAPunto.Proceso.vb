@@ -533,7 +533,6 @@ Partial Public Class frmTAPunto
         Dim idarr As Boolean = False
         Dim m As DataRow
         Dim NroTarjeta As String
-        Dim Respuesta As String
 
         Try
             idarr = False
@@ -624,9 +623,9 @@ Partial Public Class frmTAPunto
                         ' Layout: "01" for accrual or "03" for refund, then the invoice padded
                         ' with spaces to 12, the first two characters of the payment form, and the
                         ' DecimalTXT amount zero-padded to 12. PadLeft never shortens longer text.
-                        m("InfAdicionalC59") = "01" & Me.txtNroFactura.Text.PadLeft(12, CChar(" ")) & Mid(cmbFormaDePago.Text, 1, 2) & cLibBase.DecimalTXT(CTDec(Me.txtMonto.Text), 2).PadLeft(12, "0")
+                        m("InfAdicionalC59") = "01" & Me.txtNroFactura.Text.PadLeft(12, " "c) & Mid(cmbFormaDePago.Text, 1, 2) & cLibBase.DecimalTXT(CTDec(Me.txtMonto.Text), 2).PadLeft(12, "0")
                     ElseIf optDevAcreditar.Checked Then
-                        m("InfAdicionalC59") = "03" & Me.txtNroFactura.Text.PadLeft(12, CChar(" ")) & Mid(cmbFormaDePago.Text, 1, 2) & cLibBase.DecimalTXT(CTDec(Me.txtMonto.Text), 2).PadLeft(12, "0")
+                        m("InfAdicionalC59") = "03" & Me.txtNroFactura.Text.PadLeft(12, " "c) & Mid(cmbFormaDePago.Text, 1, 2) & cLibBase.DecimalTXT(CTDec(Me.txtMonto.Text), 2).PadLeft(12, "0")
                     End If
                     ' The first digit of the terminal type is followed by "4", so type 9 gives
                     ' "94". The read mode is formatted as two digits, so 5 gives "05".
@@ -642,10 +641,8 @@ Partial Public Class frmTAPunto
 
                     Dim i As Short = 3
                     Dim lRet As Boolean
-                    Respuesta = ""
                     Do
                         lRet = cLibPunto.ProcesarTarjeta(m)
-                        Respuesta = cTAPunto.Respuesta
                         i += 1
                     Loop Until lRet Or (i > 3)
 

@@ -156,7 +156,6 @@ Partial Public Class frmTAPunto
     ''' 40 gives 10 dollars.
     ''' </summary>
     Public Function PasoImporte(ByVal Importe As Decimal, ByVal MonOri As Int16, ByVal MonDes As Int16, ByVal TipCam As Decimal) As Decimal
-        Dim i As Short
         ' With the same currency, or a rate of 0, the amount comes back unchanged, so a zero rate
         ' never reaches the division.
         If MonOri = MonDes Then
@@ -175,7 +174,6 @@ Partial Public Class frmTAPunto
     End Function
 
     Private Sub CargaImpWIN()
-        Dim strImp As New PrinterSettings
         Dim Impresoras As PrinterSettings.StringCollection
         Dim i As Integer
         Dim Indice As Integer
