@@ -27,7 +27,7 @@ Public Class frmLeeTarjeta
     End Sub
 
     Private Sub frmLeeTarjeta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lblMonto.Text = IIf(Moneda = 0, "$u ", "u$s ") & CNumFto(Monto, 2)
+        lblMonto.Text = IIf(Moneda = TAPunto.TIPO_MONEDA.Pesos, "$u ", "u$s ") & CNumFto(Monto, 2)
         If cLibPunto.TipoTerminal = 9 Then lblMensaje.Text = "Ingrese la Tarjeta en el PinPad"
     End Sub
 

@@ -54,10 +54,10 @@ Partial Public Class frmTAPunto
             ' this option.
             If bInicio = True Then Exit Sub
             ' Convert from the current cTAPunto.Moneda before it is overwritten below; the third
-            ' argument is the target currency, 1 for dollars. Both the text and MontoTotal are
-            ' rounded to 2 decimals.
-            txtMonto.Text = CNumFto(PasoImporte(CTDec(txtMonto.Text), cTAPunto.Moneda, 1, cTAPunto.TipCamDolar), 2)
-            cTAPunto.MontoTotal = CTDec(CNumFto(PasoImporte(cTAPunto.MontoTotal, cTAPunto.Moneda, 1, cTAPunto.TipCamDolar), 2))
+            ' argument is the target currency. Both the text and MontoTotal are rounded to 2
+            ' decimals.
+            txtMonto.Text = CNumFto(PasoImporte(CTDec(txtMonto.Text), cTAPunto.Moneda, TAPunto.TIPO_MONEDA.Dolares, cTAPunto.TipCamDolar), 2)
+            cTAPunto.MontoTotal = CTDec(CNumFto(PasoImporte(cTAPunto.MontoTotal, cTAPunto.Moneda, TAPunto.TIPO_MONEDA.Dolares, cTAPunto.TipCamDolar), 2))
             cTAPunto.Moneda = TAPunto.TIPO_MONEDA.Dolares
             txtMonto.Focus()
         End If
@@ -68,10 +68,10 @@ Partial Public Class frmTAPunto
             lblSimbolo.Text = "$u"
             ' During load only the symbol is set; the amount is left as loaded.
             If bInicio = True Then Exit Sub
-            ' Converts from the current cTAPunto.Moneda to pesos (target 0); Moneda must be
+            ' Converts from the current cTAPunto.Moneda to pesos; Moneda must be
             ' updated only after both amounts are converted.
-            txtMonto.Text = CNumFto(PasoImporte(CTDec(txtMonto.Text), cTAPunto.Moneda, 0, cTAPunto.TipCamDolar), 2)
-            cTAPunto.MontoTotal = CTDec(CNumFto(PasoImporte(cTAPunto.MontoTotal, cTAPunto.Moneda, 0, cTAPunto.TipCamDolar), 2))
+            txtMonto.Text = CNumFto(PasoImporte(CTDec(txtMonto.Text), cTAPunto.Moneda, TAPunto.TIPO_MONEDA.Pesos, cTAPunto.TipCamDolar), 2)
+            cTAPunto.MontoTotal = CTDec(CNumFto(PasoImporte(cTAPunto.MontoTotal, cTAPunto.Moneda, TAPunto.TIPO_MONEDA.Pesos, cTAPunto.TipCamDolar), 2))
             cTAPunto.Moneda = TAPunto.TIPO_MONEDA.Pesos
             txtMonto.Focus()
         End If
@@ -157,23 +157,23 @@ Partial Public Class frmTAPunto
                 ' CargarRegistros maps these back, so both tables must change together.
                 Select Case cboModImpresora.SelectedIndex
                     Case 0
-                        cLibBase.ModImpresora = 1
+                        cLibBase.ModImpresora = TAPunto.MODELO_IMPRESORA.ESPUnROYO
                     Case 1
-                        cLibBase.ModImpresora = 3
+                        cLibBase.ModImpresora = TAPunto.MODELO_IMPRESORA.ESPDosROYOS
                     Case 2
-                        cLibBase.ModImpresora = 4
+                        cLibBase.ModImpresora = TAPunto.MODELO_IMPRESORA.ESPUnROYOComprimido
                     Case Else
-                        cLibBase.ModImpresora = 10
+                        cLibBase.ModImpresora = TAPunto.MODELO_IMPRESORA.ESTANDAR
                 End Select
 
 
-                ' Type 2 uses a Windows printer name and type 0 a serial port; any other type
+                ' A Windows printer uses its name and a serial printer its port; any other type
                 ' leaves the stored name and port unchanged.
                 Select Case cLibBase.TipoImpresora
-                    Case 2
+                    Case TAPunto.TIPO_IMPRESORA.Windows
                         cLibBase.NombreImpresora = Fto.CNullStr(CboImpWIN.Text).Trim
                         cLibBase.PuertoSerial = 0
-                    Case 0
+                    Case TAPunto.TIPO_IMPRESORA.Serial
                         cLibBase.NombreImpresora = ""
                         cLibBase.PuertoSerial = CShort(CboComm.SelectedIndex)
                 End Select
@@ -183,8 +183,8 @@ Partial Public Class frmTAPunto
             Else
                 ' With printing off, these defaults match the combo positions CargarRegistros
                 ' selects in its own no-print branch.
-                cLibBase.TipoImpresora = 2
-                cLibBase.ModImpresora = 10
+                cLibBase.TipoImpresora = TAPunto.TIPO_IMPRESORA.Windows
+                cLibBase.ModImpresora = TAPunto.MODELO_IMPRESORA.ESTANDAR
                 cLibBase.PuertoSerial = 0
                 cLibBase.NombreImpresora = ""
                 cLibBase.Copias = 1
@@ -338,20 +338,20 @@ Partial Public Class frmTAPunto
                 cboDestino.SelectedIndex = .TipoImpDestino
                 cboImpresora.SelectedIndex = .TipoImpresora
                 Select Case .ModImpresora
-                    Case 1
+                    Case TAPunto.MODELO_IMPRESORA.ESPUnROYO
                         cboModImpresora.SelectedIndex = 0
-                    Case 3
+                    Case TAPunto.MODELO_IMPRESORA.ESPDosROYOS
                         cboModImpresora.SelectedIndex = 1
-                    Case 4
+                    Case TAPunto.MODELO_IMPRESORA.ESPUnROYOComprimido
                         cboModImpresora.SelectedIndex = 2
                     Case Else
                         cboModImpresora.SelectedIndex = 3
                 End Select
                 Select Case .TipoImpresora
-                    Case 2
+                    Case TAPunto.TIPO_IMPRESORA.Windows
                         CboImpWIN.SelectedText = cLibBase.NombreImpresora
                         CboComm.SelectedIndex = 0
-                    Case 0
+                    Case TAPunto.TIPO_IMPRESORA.Serial
                         CboComm.SelectedIndex = CInt(.PuertoSerial)
 
                 End Select

@@ -24,18 +24,18 @@ Partial Public Class frmTAPunto
 
         Try
             If BandaTarjeta.Trim = "" Then
-                ' A balance query sends amount 0 and currency 0 to the reader. Otherwise the
-                ' amount comes from txtMonto, with currency 0 for pesos and 1 for anything else.
+                ' A balance query sends amount 0 in pesos to the reader. Otherwise the amount comes
+                ' from txtMonto, in pesos when that option is checked and in dollars otherwise.
                 If Not optConsulta.Checked Then
                     fLT.Monto = CTDec(txtMonto.Text)
                     If optPesos.Checked Then
-                        fLT.Moneda = 0
+                        fLT.Moneda = TAPunto.TIPO_MONEDA.Pesos
                     Else
-                        fLT.Moneda = 1
+                        fLT.Moneda = TAPunto.TIPO_MONEDA.Dolares
                     End If
                 Else
                     fLT.Monto = 0
-                    fLT.Moneda = 0
+                    fLT.Moneda = TAPunto.TIPO_MONEDA.Pesos
                 End If
                 fLT.QLee = frmLeeTarjeta.Tipo_Leer.Tarjeta
                 fLT.CargarLib(cLibPunto, cLeerTarjeta)
