@@ -1428,7 +1428,7 @@ Salir:
       Catch ex As Exception
 
          LiberarVariables()
-         BorrarCajaLecura()
+         BorrarCajaLectura()
 
          bRetorna = False
 
@@ -1502,7 +1502,7 @@ Salir:
       Catch ex As Exception
 
          LiberarVariables()
-         BorrarCajaLecura()
+         BorrarCajaLectura()
 
          bRetorna = False
 
@@ -1743,7 +1743,7 @@ Salir:
                sOperacion = "E"
          End Select
 
-         ' PerBanda stays True only for a balance query. The Finally block skips BorrarCajaLecura
+         ' PerBanda stays True only for a balance query. The Finally block skips BorrarCajaLectura
          ' for that operation, so the stored card read survives and can be reused by the next
          ' operation.
          cLibLeer.PerBanda = False
@@ -2050,7 +2050,7 @@ Salir:
 
          ' A balance query keeps the stored read so the same card can be used for the next
          ' operation.
-         If nOperacion <> TAPunto.TIPO_OPERACION.ConsultaTarjeta Then BorrarCajaLecura()
+         If nOperacion <> TAPunto.TIPO_OPERACION.ConsultaTarjeta Then BorrarCajaLectura()
 
          bRetorna = bAprobado
 
@@ -2613,7 +2613,7 @@ SalirProceso:
 
    End Sub
 
-   Private Sub BorrarCajaLecura()
+   Private Sub BorrarCajaLectura()
 
       Try
          ' Only TAPunto operations delete the stored read, and not while PerBanda asks to keep it.

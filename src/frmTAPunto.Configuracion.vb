@@ -30,7 +30,7 @@ Partial Public Class frmTAPunto
     ''' This handles Click, not CheckedChanged, so checking the option by code does not run it; Load
     ''' calls it directly, and the arguments are unused.
     ''' </summary>
-    Private Sub optConsulta_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optConsulta.Click
+    Private Sub optConsulta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optConsulta.Click
         If optConsulta.Checked Then
             HabilitarDatosTransaccion(False, False, False, False)
             ' A balance query always starts from an amount of 0.00.
@@ -433,7 +433,7 @@ Partial Public Class frmTAPunto
             bInicio = True
             CargaImpWIN()
             Call CargarRegistros()
-            optConsulta_CheckedChanged(Nothing, Nothing)
+            optConsulta_Click(Nothing, Nothing)
             Call Iniciar()
             If Not IsNothing(cLibBase) Then
                 SetEstadoConexion(cLibBase.TcpEstado)

@@ -118,7 +118,7 @@ Partial Public Class frmTAPunto
             ' In query mode the option handler runs again instead of returning to the amount box,
             ' which accepts no typing in that mode.
             If optConsulta.Checked Then
-                optConsulta_CheckedChanged(Nothing, Nothing)
+                optConsulta_Click(Nothing, Nothing)
             Else
                 txtMonto.Focus()
             End If
@@ -530,19 +530,19 @@ Partial Public Class frmTAPunto
         Dim mboperacion As Boolean
         Dim mbmonto As Boolean
 
-        Dim idarr As Boolean = False
-        Dim m As DataRow
+        Dim bDeshabilitado As Boolean = False
+        Dim drMen As DataRow
         Dim NroTarjeta As String
 
         Try
-            idarr = False
+            bDeshabilitado = False
             mbmonto = gpbMonto.Enabled
             mboperacion = gpbOperacion.Enabled
             mbtarjeta = gpbDTarjeta.Enabled
             mbitransaccion = gpbITransaccion.Enabled
 
             ' Controls stay disabled while processing, and Finally restores their saved states.
-            ' idarr marks that the disabling took place.
+            ' bDeshabilitado marks that the disabling took place.
             gpbITransaccion.Enabled = False
             gpbDTarjeta.Enabled = False
             gpbOperacion.Enabled = False
@@ -551,15 +551,15 @@ Partial Public Class frmTAPunto
             cmdProcesar.Enabled = False
             cmdCancelar.Enabled = False
             cmdNueva.Enabled = False
-            idarr = True
+            bDeshabilitado = True
 
-            m = NadISO.CrearEstructura
-            m("Empresa") = cTAPunto.Empresa
-            m("Caja") = cTAPunto.Caja
-            m("Deposito") = cTAPunto.Deposito
-            m("Fecha") = Date.Now
-            m("Hora") = Format(Date.Now, "HH:mm:ss")
-            m("Modo") = "L"
+            drMen = NadISO.CrearEstructura
+            drMen("Empresa") = cTAPunto.Empresa
+            drMen("Caja") = cTAPunto.Caja
+            drMen("Deposito") = cTAPunto.Deposito
+            drMen("Fecha") = Date.Now
+            drMen("Hora") = Format(Date.Now, "HH:mm:ss")
+            drMen("Modo") = "L"
             With NadISO
                 If optCierre.Checked Then
                     lblICierre.Text = "CIERRE DE LOTE"
@@ -569,92 +569,92 @@ Partial Public Class frmTAPunto
                     ' used for both ids. For example, "12-Name" gives 12. Text without "-" throws
                     ' and lands in the Catch.
                     NroTarjeta = cmbTarjeta.Text.Trim : NroTarjeta = NroTarjeta.Substring(0, NroTarjeta.IndexOf("-"))
-                    m("IdTarjeta") = CTShort(NroTarjeta)
-                    m("IDConcentrador") = CTShort(NroTarjeta)
-                    m("Operacion") = "T"
+                    drMen("IdTarjeta") = CTShort(NroTarjeta)
+                    drMen("IDConcentrador") = CTShort(NroTarjeta)
+                    drMen("Operacion") = "T"
 
                     ' Handlers are attached only around the ProcesarCierre call; Finally removes them,
                     ' even when it throws.
                     AddHandler cLibPunto.ProcesoTransaccion, AddressOf ProcesoTransaccion
                     AddHandler cLibPunto.ProcesoCierre, AddressOf ProcesoCierre
-                    cLibPunto.ProcesarCierre(m)
+                    cLibPunto.ProcesarCierre(drMen)
 
-                    lblICierre.Text = m("Respuesta")
+                    lblICierre.Text = drMen("Respuesta")
                 Else
                     ' Only refunds send txtDocOrg. All other operations send 0.
-                    m("NroDocOriginal") = 0
+                    drMen("NroDocOriginal") = 0
 
                     If optCanjePto.Checked Then
-                        m("Operacion") = "C"
+                        drMen("Operacion") = "C"
                     ElseIf optAcreditar.Checked Then
-                        m("Operacion") = "A"
+                        drMen("Operacion") = "A"
                     ElseIf optDevAcreditar.Checked Then
-                        m("Operacion") = "D" : m("NroDocOriginal") = txtDocOrg.Text
+                        drMen("Operacion") = "D" : drMen("NroDocOriginal") = txtDocOrg.Text
                     ElseIf optDevCanjePto.Checked Then
-                        m("Operacion") = "G" : m("NroDocOriginal") = txtDocOrg.Text
+                        drMen("Operacion") = "G" : drMen("NroDocOriginal") = txtDocOrg.Text
                     ElseIf optConsulta.Checked Then
-                        m("Operacion") = "V"
+                        drMen("Operacion") = "V"
                     End If
-                    If optPesos.Checked Then m("Moneda") = TAPunto.TIPO_MONEDA.Pesos Else m("Moneda") = TAPunto.TIPO_MONEDA.Dolares
-                    m("Monto") = Math.Round(CTDec(txtMonto.Text), 2)
+                    If optPesos.Checked Then drMen("Moneda") = TAPunto.TIPO_MONEDA.Pesos Else drMen("Moneda") = TAPunto.TIPO_MONEDA.Dolares
+                    drMen("Monto") = Math.Round(CTDec(txtMonto.Text), 2)
 
-                    m("IdTarjeta") = cLeerTarjeta.ParTarjeta.IdTarjeta
-                    m("IDConcentrador") = cLeerTarjeta.ParTarjeta.IDConcentrador
-                    m("Tarjeta") = cLeerTarjeta.ParTarjeta.Nombre
-                    m("TrackI") = cLeerTarjeta.TrackI
-                    m("TrackII") = cLeerTarjeta.TrackII
-                    m("NroTarjeta") = cLeerTarjeta.NroTarjeta
+                    drMen("IdTarjeta") = cLeerTarjeta.ParTarjeta.IdTarjeta
+                    drMen("IDConcentrador") = cLeerTarjeta.ParTarjeta.IDConcentrador
+                    drMen("Tarjeta") = cLeerTarjeta.ParTarjeta.Nombre
+                    drMen("TrackI") = cLeerTarjeta.TrackI
+                    drMen("TrackII") = cLeerTarjeta.TrackII
+                    drMen("NroTarjeta") = cLeerTarjeta.NroTarjeta
 
-                    m("Titular") = txtTitular.Text
-                    m("Vencimiento") = txtVencimiento.Text
-                    m("CVV") = txtCVC.Text
+                    drMen("Titular") = txtTitular.Text
+                    drMen("Vencimiento") = txtVencimiento.Text
+                    drMen("CVV") = txtCVC.Text
                     ' Dashes are removed and the text is cut to 12 characters. For example,
                     ' "1.234.567-8" becomes "1.234.5678".
-                    m("CI") = Mid(Replace(txtCI.Text, "-", ""), 1, 12)
-                    m("Plan") = 0
-                    m("TipoPlan") = 0
-                    m("Cuotas") = 1
-                    m("IDTarjetaPlan") = 0
-                    m("Manual") = IIf(cTAPunto.Manual, "1", "0")
-                    m("NroDocumento") = ""
-                    m("UsuCI") = Mid(Replace(txtCiUsu.Text, "-", ""), 1, 12)
-                    m("InfAdicionalC59") = ""
+                    drMen("CI") = Mid(Replace(txtCI.Text, "-", ""), 1, 12)
+                    drMen("Plan") = 0
+                    drMen("TipoPlan") = 0
+                    drMen("Cuotas") = 1
+                    drMen("IDTarjetaPlan") = 0
+                    drMen("Manual") = IIf(cTAPunto.Manual, "1", "0")
+                    drMen("NroDocumento") = ""
+                    drMen("UsuCI") = Mid(Replace(txtCiUsu.Text, "-", ""), 1, 12)
+                    drMen("InfAdicionalC59") = ""
                     If optAcreditar.Checked Then
                         ' Layout: "01" for accrual or "03" for refund, then the invoice padded
                         ' with spaces to 12, the first two characters of the payment form, and the
                         ' DecimalTXT amount zero-padded to 12. PadLeft never shortens longer text.
-                        m("InfAdicionalC59") = "01" & Me.txtNroFactura.Text.PadLeft(12, " "c) & Mid(cmbFormaDePago.Text, 1, 2) & cLibBase.DecimalTXT(CTDec(Me.txtMonto.Text), 2).PadLeft(12, "0")
+                        drMen("InfAdicionalC59") = "01" & Me.txtNroFactura.Text.PadLeft(12, " "c) & Mid(cmbFormaDePago.Text, 1, 2) & cLibBase.DecimalTXT(CTDec(Me.txtMonto.Text), 2).PadLeft(12, "0")
                     ElseIf optDevAcreditar.Checked Then
-                        m("InfAdicionalC59") = "03" & Me.txtNroFactura.Text.PadLeft(12, " "c) & Mid(cmbFormaDePago.Text, 1, 2) & cLibBase.DecimalTXT(CTDec(Me.txtMonto.Text), 2).PadLeft(12, "0")
+                        drMen("InfAdicionalC59") = "03" & Me.txtNroFactura.Text.PadLeft(12, " "c) & Mid(cmbFormaDePago.Text, 1, 2) & cLibBase.DecimalTXT(CTDec(Me.txtMonto.Text), 2).PadLeft(12, "0")
                     End If
                     ' The first digit of the terminal type is followed by "4", so type 9 gives
                     ' "94". The read mode is formatted as two digits, so 5 gives "05".
-                    m("TipoTerminal") = Mid(Format(Val(cLibPunto.TipoTerminal), "0"), 1, 1) & "4"
-                    m("ModoLectura") = Mid(Format(Val(cTAPunto.ModoLectura), "00"), 1, 2)
+                    drMen("TipoTerminal") = Mid(Format(Val(cLibPunto.TipoTerminal), "0"), 1, 1) & "4"
+                    drMen("ModoLectura") = Mid(Format(Val(cTAPunto.ModoLectura), "00"), 1, 2)
 
-                    m("ApNombre") = ""
-                    m("Lote") = 0
-                    m("MontoAcred") = 0
+                    drMen("ApNombre") = ""
+                    drMen("Lote") = 0
+                    drMen("MontoAcred") = 0
 
-                    ' Only the screen is masked. m already holds the real values.
+                    ' Only the screen is masked. drMen already holds the real values.
                     OcultarDatosTarjeta()
 
                     Dim i As Short = 3
                     Dim lRet As Boolean
                     Do
-                        lRet = cLibPunto.ProcesarTarjeta(m)
+                        lRet = cLibPunto.ProcesarTarjeta(drMen)
                         i += 1
                     Loop Until lRet Or (i > 3)
 
-                    RespuestaTarjeta(m)
+                    RespuestaTarjeta(drMen)
 
                 End If
             End With
         Catch ex As Exception
             MsgBox("ERROR al Procesar Transaccion - ", vbCritical)
-            If idarr AndAlso Not IsNothing(m) Then
-                m("CodRespuesta") = "N1"
-                m("Respuesta") = "ERROR al Procesar Transaccion - "
+            If bDeshabilitado AndAlso Not IsNothing(drMen) Then
+                drMen("CodRespuesta") = "N1"
+                drMen("Respuesta") = "ERROR al Procesar Transaccion - "
             End If
         Finally
             RemoveHandler cLibPunto.ProcesoTransaccion, AddressOf ProcesoTransaccion
@@ -671,9 +671,9 @@ Partial Public Class frmTAPunto
             ' through CargarRespuesta and then runs cmdCancelar_Click. A standalone form resets
             ' for a new transaction.
             Application.DoEvents()
-            If idarr Then
+            If bDeshabilitado Then
                 If cLibBase.Componente Then
-                    CargarRespuesta(m)
+                    CargarRespuesta(drMen)
                     cmdCancelar_Click(Nothing, Nothing)
                 Else
                     cmdNueva_Click(Nothing, Nothing)

@@ -203,7 +203,7 @@ Partial Public Class frmTAPunto
     ''' field and leaves the result False.
     ''' </summary>
     Private Function ValidarDatosTransaccion() As Boolean
-        Dim Fec As String
+        Dim ErrorFecha As String
         Dim mValido As Boolean = False
 
         Try
@@ -239,8 +239,8 @@ Partial Public Class frmTAPunto
 
             If Not optConsulta.Checked Then
                 'Valido Fecha Tarjeta
-                If Not cLeerTarjeta.ValidaFechaTarjeta(Me.cLeerTarjeta.ParTarjeta.IDConcentrador, txtVencimiento.Text, Fec) Then
-                    MsgBox(Fec, MsgBoxStyle.Exclamation, Me.ProductName)
+                If Not cLeerTarjeta.ValidaFechaTarjeta(Me.cLeerTarjeta.ParTarjeta.IDConcentrador, txtVencimiento.Text, ErrorFecha) Then
+                    MsgBox(ErrorFecha, MsgBoxStyle.Exclamation, Me.ProductName)
                     If txtVencimiento.Enabled Then txtVencimiento.Focus()
                     Exit Function
                 End If
